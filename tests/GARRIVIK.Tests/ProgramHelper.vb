@@ -37,7 +37,7 @@ Public Module ProgramHelper
             uiThread.SetApartmentState(ApartmentState.STA)
             uiThread.IsBackground = True
             uiThread.Start()
-            AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf RemoveMadeFiles
+            AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf RemoveMadeFiles
         End If
         Dim failure As ExceptionDispatchInfo = Nothing
         Dim done As New ManualResetEventSlim
@@ -63,14 +63,18 @@ Public Module ProgramHelper
     ''' Writes path.txt and startupMode.dat beside the test host, with the extension lists and
     ''' images that ship with the program, and shows Form1 as My.MyApplication does.
     ''' </summary>
-    Public Function LoadForm1(ByVal pathLines As String, Optional ByVal startupMode As String = "single", Optional ByVal level As Integer = 2, Optional ByVal lnk As String = "showLnk") As Form1
+    Public Function LoadForm1(ByVal pathLines As String, Optional ByVal startupMode As String = "single", Optional ByVal level As Integer = 2, Optional ByVal lnk As String = "showLnk", Optional ByVal videoExtensions As String = Nothing) As Form1
         Dim shipped As String = AppDomain.CurrentDomain.BaseDirectory
         For Each name As String In {"videoExtensionList.txt", "imageExtensionList.txt", "image/GARRIVIK.ico", "image/meta.data"}
             Directory.CreateDirectory(Path.GetDirectoryName(StartupFile(name)))
             File.Copy(Path.Combine(shipped, name), StartupFile(name), True)
         Next
+        If videoExtensions IsNot Nothing Then WriteStartupFile("videoExtensionList.txt", videoExtensions)
         WriteStartupFile("path.txt", pathLines)
         WriteStartupFile("startupMode.dat", startupMode & vbLf & level & vbLf & lnk)
+        For Each name As String In {"searchString.dat", "searchString2.dat", "list.jpg"}
+            File.Delete(StartupFile(name))
+        Next
         madeFiles.AddRange({"videoExtensionList.txt", "imageExtensionList.txt", "image/GARRIVIK.ico", "image/meta.data", "searchString.dat", "searchString2.dat", "list.jpg"})
         If dialogTimer Is Nothing Then
             dialogTimer = New System.Windows.Forms.Timer With {.Interval = 50}
@@ -109,6 +113,11 @@ Public Module ProgramHelper
         Return root
     End Function
 
+    ''' <summary>The share-style path.txt line (\\tmp\x) that reaches a folder under MONO_IOMAP.</summary>
+    Public Function Share(ByVal folder As String) As String
+        Return "\\" & folder.TrimStart("/"c).Replace("/", "\")
+    End Function
+
     Public Function Items(ByVal list As ListBox) As String()
         Return list.Items.Cast(Of Object).Select(Function(item) item.ToString).ToArray
     End Function
@@ -120,7 +129,7 @@ Public Module ProgramHelper
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not open.Modal OrElse (Answer IsNot Nothing AndAlso Answer(open)) Then Continue For
+            If Not open.Modal OrElse Not open.Visible OrElse (Answer IsNot Nothing AndAlso Answer(open)) Then Continue For
             If open.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(open)))
                 open.DialogResult = DialogResult.Yes

@@ -12,3 +12,54 @@ Public Class StartTests
              End Sub)
     End Sub
 End Class
+
+Public Class UpdateTests
+    <Fact>
+    Public Sub Update_ListsDownToTheLevel_AndListAllGoesDeeper()
+        Dim root As String = Tree("a/b/c/deep.mp4")
+        OnUI(Sub()
+                 Dim main As Form1 = LoadForm1(root, level:=1)
+                 Assert.Equal({root, root & "/a"}, Items(main.ListBox1))
+                 main.cbListAll.Checked = True
+                 main.Button2.PerformClick()
+                 Assert.Equal({root, root & "/a", root & "/a/b", root & "/a/b/c"}, Items(main.ListBox1))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Update_ListsShortcuts_UnlessStartupModeHidesThem()
+        Dim root As String = Tree("film.lnk", "a/x.mp4")
+        OnUI(Sub() Assert.Contains(root & "/film.lnk", Items(LoadForm1(root).ListBox1)))
+        OnUI(Sub() Assert.DoesNotContain(root & "/film.lnk", Items(LoadForm1(root, lnk:="hiddenLnk").ListBox1)))
+    End Sub
+
+    <Fact>
+    Public Sub Update_KnowsVideosByTheExtensionListFile()
+        Dim root As String = Tree("a/x.OGM", "b/y.avi")
+        OnUI(Sub() Assert.Equal({root, root & "/a"}, Items(LoadForm1(root, videoExtensions:=" .ogm " & vbLf & vbLf & ".mp4").ListBox1)))
+    End Sub
+
+    <Fact>
+    Public Sub Update_InMultipathMode_ListsTheSharePathsTogether()
+        Dim first As String = Tree("a/x.mp4")
+        Dim second As String = Tree("b/y.mp4")
+        OnUI(Sub()
+                 Dim main As Form1 = LoadForm1(Share(first) & vbLf & Share(second), startupMode:="multipath")
+                 Dim listed As String() = Items(main.ListBox1)
+                 Assert.Equal(4, listed.Length)
+                 Assert.Contains(listed, Function(item) item.EndsWith(Path.GetFileName(first) & "/a"))
+                 Assert.Contains(listed, Function(item) item.EndsWith(Path.GetFileName(second) & "/b"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DriveLabels_StandBesideTheList_WithFreeAndTotalSpace()
+        Dim root As String = Tree("a/x.mp4")
+        OnUI(Sub()
+                 Dim main As Form1 = LoadForm1(root)
+                 Dim driveLabel As Control = main.Controls("alb80")
+                 Assert.True(driveLabel.Visible)
+                 Assert.Matches("^Free in .+\r\n[0-9.,]+ [MGT]B\r\n-+\r\n\(MAX\.\)\r\n[0-9.,]+ [MGT]B$", driveLabel.Text)
+             End Sub)
+    End Sub
+End Class
