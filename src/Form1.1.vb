@@ -54,6 +54,18 @@ Partial Public Class Form1
         InitializeComponent()
     End Sub
 
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
 #Region "video and extension list"
     Public Function isVideoFile(ByVal dir As FileInfo)
         ' The same substring test as isImageFile, over the video extensions.
