@@ -38,4 +38,32 @@ Public Class BrowseTests
                  Assert.False(main.ListBox1.Enabled)
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub OpenTopFolder_HandsTheSelectedFolderToTheDesktop()
+        Dim root As String = Tree("a/x.mp4")
+        OnUI(Sub()
+                 Dim main As Form1 = LoadForm1(root)
+                 Messages.Clear()
+                 main.Button4.PerformClick()
+                 Assert.Empty(Messages)
+                 main.ListBox1.SelectedItem = root & "/a"
+                 main.Button4.PerformClick()
+                 ' Mono here has no desktop to open the folder with: the program shows the failure it catches.
+                 Assert.Single(Messages)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TrayMenu_ExitClosesTheWindow_AndAboutShowsTheVersion()
+        Dim root As String = Tree("a/x.mp4")
+        OnUI(Sub()
+                 Dim main As Form1 = LoadForm1(root)
+                 Assert.Same(main.ContextMenuStrip1, main.NotifyIcon1.ContextMenuStrip)
+                 main.AboutGARRIVIKToolStripMenuItem.PerformClick()
+                 Assert.Contains(Messages, Function(m) m.Contains("Version 1.2.6"))
+                 main.ToolStripMenuItem2.PerformClick()
+                 Assert.True(main.IsDisposed)
+             End Sub)
+    End Sub
 End Class
