@@ -50,8 +50,7 @@ Public Class PlayAndExportTests
                  Dim main As Form1 = LoadForm1(root)
                  Dim heights As New List(Of Integer)
                  For Each keyword As String In {"", "alpha"}
-                     main.TextBox2.Text = keyword
-                     Pump(700)
+                     Search(main, keyword)
                      main.Button5.PerformClick()
                      Dim bytes As Byte() = File.ReadAllBytes(StartupFile("list.jpg"))
                      Assert.Equal(New Byte() {&HFF, &HD8}, bytes.Take(2))

@@ -86,7 +86,7 @@ Public Module ProgramHelper
         Return main
     End Function
 
-    Public Sub WriteStartupFile(ByVal name As String, ByVal text As String)
+    Private Sub WriteStartupFile(ByVal name As String, ByVal text As String)
         File.WriteAllText(StartupFile(name), text)
         madeFiles.Add(name)
     End Sub
@@ -100,15 +100,20 @@ Public Module ProgramHelper
         End While
     End Sub
 
+    ''' <summary>Types keywords in the search box (搜尋) and waits for the search to run.</summary>
+    Public Sub Search(ByVal main As Form1, ByVal keywords As String)
+        main.TextBox2.Text = keywords
+        Pump(700)
+    End Sub
+
     ''' <summary>Makes a new folder tree holding the given files (paths with /) and returns its root.</summary>
     Public Function Tree(ByVal ParamArray files As String()) As String
         Dim root As String = Path.Combine(Path.GetTempPath(), "garrivik-" & Guid.NewGuid().ToString("N").Substring(0, 8))
         For Each name As String In files
             Dim full As String = Path.Combine(root, name)
             Directory.CreateDirectory(Path.GetDirectoryName(full))
-            If Not name.EndsWith("/") Then File.WriteAllText(full, name)
+            File.WriteAllText(full, name)
         Next
-        Directory.CreateDirectory(root)
         madeFiles.Add(root)
         Return root
     End Function

@@ -1,11 +1,6 @@
 Imports GARRIVIK
 
 Public Class SearchTests
-    Private Shared Sub Search(ByVal main As Form1, ByVal keywords As String)
-        main.TextBox2.Text = keywords
-        Pump(700)
-    End Sub
-
     <Fact>
     Public Sub Search_KeepsFoldersMatchingEveryKeyword_InPathOrFileNames_AndXBringsTheListBack()
         Dim root As String = Tree("alpha one/x.mp4", "alpha gamma/y.mp4", "delta/zeta.mp4")
