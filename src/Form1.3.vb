@@ -358,10 +358,10 @@ Partial Public Class Form1
 		Dim searchStr As String = ""
 		For i = 0 To Me.AL.Count - 1
 			Application.DoEvents()
-			Dim currentPath As String = Me.AL(i).ToString.Trim.ToLower
+			Dim currentPath As String = Me.AL(i).ToString.Trim
 			Dim nextPath As String = ""
 			If i < Me.AL.Count - 1 Then
-				nextPath = Me.AL(i + 1).ToString.Trim.ToLower
+				nextPath = Me.AL(i + 1).ToString.Trim
 			Else
 				nextPath = ""
 			End If
@@ -429,7 +429,7 @@ Partial Public Class Form1
 			Application.DoEvents()
 
 			isMatch = False
-			If isDrive = True And ComboBox1.Items(i).ToString.IndexOf(":") = 1 Then
+			If isDrive = True And (ComboBox1.Items(i).ToString.IndexOf(":") = 1 Or ComboBox1.Items(i).ToString.IndexOf("/") = 0) Then
 				isMatch = True
 			ElseIf isDrive = False And ComboBox1.Items(i).ToString.IndexOf("\\") = 0 Then
 				isMatch = True

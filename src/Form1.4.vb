@@ -53,7 +53,7 @@ Partial Public Class Form1
                 Application.DoEvents()
                 oneString = mainList(i).ToString.Trim.ToLower
                 oneString = oneString & insideListDate(i).ToString
-                oneString = Replace(oneString, TextBox1.Text.Trim.ToLower & "\", "")
+                oneString = Replace(oneString, TextBox1.Text.Trim.ToLower & Path.DirectorySeparatorChar, "")
                 splitedWords = SplitWords(oneString)
                 oneString = String.Join("", splitedWords)
 
@@ -512,15 +512,17 @@ Partial Public Class Form1
                 ComboBox1.Items.Add(path)
             End If
 
-            If InStr(path, ":") = 2 Then
+            If InStr(path, ":") = 2 Or InStr(path, "/") = 1 Then
                 localPathList.Add(path)
                 path = path.ToLower
 
                 Dim v As Integer
                 v = Val(System.Text.Encoding.Default.GetBytes(path.Substring(0, 1))(0).ToString)
 
-                If (v >= 97 And v <= 122) Then
-                    If Directory.Exists(path) Then
+                ' A / line (47) is chosen ahead of share paths and after any drive letter. It is
+                ' checked as listed, since its folders' case counts.
+                If (v >= 97 And v <= 122) Or v = 47 Then
+                    If Directory.Exists(localPathList(localPathList.Count - 1)) Then
                         If v > highestLetter Then
                             highestLetter = v
                             targetPathChoiceValue = lineNum

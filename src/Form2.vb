@@ -82,9 +82,10 @@ Public Class Form2
                 ' The marker separates server paths from client paths in the multipath layout. It
                 ' never goes into either list.
                 If String.Compare(lineObj, "++++++++++++++++Remote Path++++++++++++++++") <> 0 Then
-                    ' A colon at position 2 marks a drive path such as C:\Movie. A leading \\
-                    ' marks a share path. Any other line is kept only in originalList.
-                    If InStr(lineObj, ":") = 2 Then
+                    ' A colon at position 2 marks a drive path such as C:\Movie, and a leading / a
+                    ' local folder such as /home/films. A leading \\ marks a share path. Any other
+                    ' line is kept only in originalList.
+                    If InStr(lineObj, ":") = 2 Or InStr(lineObj, "/") = 1 Then
                         ListBoxServer.Items.Add(lineObj)
                         serverList.Add(lineObj)
                     ElseIf InStr(lineObj, "\\") = 1 Then

@@ -14,28 +14,27 @@ Public Class PathSettingTests
     End Sub
 
     <Fact>
-    Public Sub Saved_WritesBothListsInterleaved_AndTheStartupMode_AndForm1ListsTheNewPath()
-        Dim root As String = Tree("a/x.mp4")
+    Public Sub Saved_KeepsTheLocalPaths_WritesBothListsInterleaved_AndTheStartupMode_AndForm1ListsAgain()
+        Dim root As String = Tree("a/b/c/x.mp4")
         OnUI(Sub()
-                 Dim main As Form1 = LoadForm1("C:\old" & vbLf & "\\srv\share")
+                 Dim main As Form1 = LoadForm1("C:\old" & vbLf & root & vbLf & "\\srv\share")
+                 Assert.Equal({root, root & "/a", root & "/a/b"}, Items(main.ListBox1))
                  Dim loaded As String()() = Nothing
                  PathSetting(main, Sub(setting)
                                        loaded = {Items(setting.ListBoxServer), Items(setting.ListBoxClient)}
                                        setting.ListBoxServer.SelectedIndex = 0
                                        setting.btnServerDel.PerformClick()
-                                       For Each added As String In {root, "E:\more"}
-                                           setting.tbServerPath.Text = added
-                                           setting.btnServerAdd.PerformClick()
-                                       Next
+                                       setting.tbServerPath.Text = "E:\more"
+                                       setting.btnServerAdd.PerformClick()
                                        setting.defaultFolderLv.Value = 3
                                        setting.chbHiddenLnk.Checked = True
                                        setting.btnSave.PerformClick()
                                    End Sub)
-                 Assert.Equal({New String() {"C:\old"}, New String() {"\\srv\share"}}, loaded)
+                 Assert.Equal({New String() {"C:\old", root}, New String() {"\\srv\share"}}, loaded)
                  Assert.Equal({root, "\\srv\share", "E:\more"}, File.ReadAllLines(StartupFile("path.txt")))
                  Assert.Equal({"single", "3", "hiddenLnk"}, File.ReadAllLines(StartupFile("startupMode.dat")))
                  Assert.Equal(root, main.TextBox1.Text)
-                 Assert.Equal({root, root & "/a"}, Items(main.ListBox1))
+                 Assert.Equal({root, root & "/a", root & "/a/b", root & "/a/b/c"}, Items(main.ListBox1))
              End Sub)
     End Sub
 

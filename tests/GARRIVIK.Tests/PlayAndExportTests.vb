@@ -56,7 +56,7 @@ Public Class PlayAndExportTests
                      Assert.Equal(New Byte() {&HFF, &HD8}, bytes.Take(2))
                      heights.Add(New Bitmap(New MemoryStream(bytes)).Height)
                  Next
-                 Assert.Equal({root, root & "/a"}, Items(main.ListBox1))
+                 Assert.Equal({root & "/a"}, Items(main.ListBox1))
                  Assert.True(heights(0) > heights(1))
                  Assert.Contains(StartupFile("list.jpg"), main.ToolStripStatusLabel1.Text)
              End Sub)

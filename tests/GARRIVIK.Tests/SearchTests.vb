@@ -2,15 +2,17 @@ Imports GARRIVIK
 
 Public Class SearchTests
     <Fact>
-    Public Sub Search_KeepsFoldersMatchingEveryKeyword_InPathOrFileNames_AndXBringsTheListBack()
-        Dim root As String = Tree("alpha one/x.mp4", "alpha gamma/y.mp4", "delta/zeta.mp4")
+    Public Sub Search_KeepsFoldersMatchingEveryKeyword_InPathOrFileNames_NotInTheRootPath_AndXBringsTheListBack()
+        Dim root As String = Tree("alpha one/x.mp4", "alpha gamma/y.mp4", "Delta/zeta.mp4")
         OnUI(Sub()
                  Dim main As Form1 = LoadForm1(root)
                  Dim all As String() = Items(main.ListBox1)
                  Search(main, "gamma alpha")
                  Assert.Equal({root & "/alpha gamma"}, Items(main.ListBox1))
                  Search(main, "zeta")
-                 Assert.Equal({root, root & "/delta"}, Items(main.ListBox1))
+                 Assert.Equal({root & "/Delta"}, Items(main.ListBox1))
+                 Search(main, "garrivik")
+                 Assert.Equal({root}, Items(main.ListBox1))
                  Raise(main, "lbClear_Click", main.lbClear, EventArgs.Empty)
                  Assert.Equal("", main.TextBox2.Text)
                  Assert.Equal(all, Items(main.ListBox1))

@@ -7,7 +7,7 @@ Public Class StartTests
         OnUI(Sub()
                  Dim main As Form1 = LoadForm1(root)
                  Assert.Equal({root, root & "/a", root & "/b", root & "/b/c"}, Items(main.ListBox1))
-                 Assert.StartsWith("4 個資料夾內找到", main.lbListInfo.Text)
+                 Assert.Equal("4 個資料夾內找到 2 個影片檔", main.lbListInfo.Text)
                  Assert.Contains(Messages, Function(m) m.Contains("試用期已過"))
              End Sub)
     End Sub
@@ -40,16 +40,15 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
-    Public Sub Update_InMultipathMode_ListsTheSharePathsTogether()
+    Public Sub Update_InMultipathMode_ListsTheLocalPathsTogether_AheadOfTheSharePaths()
         Dim first As String = Tree("a/x.mp4")
         Dim second As String = Tree("b/y.mp4")
+        Dim remote As String = Tree("c/z.mp4")
         OnUI(Sub()
-                 Dim main As Form1 = LoadForm1(Share(first) & vbLf & Share(second), startupMode:="multipath")
-                 Dim listed As String() = Items(main.ListBox1)
-                 Assert.Equal(4, listed.Length)
-                 Assert.Contains(listed, Function(item) item.EndsWith(Path.GetFileName(first) & "/a"))
-                 Assert.Contains(listed, Function(item) item.EndsWith(Path.GetFileName(second) & "/b"))
+                 Dim main As Form1 = LoadForm1(Share(remote) & vbLf & first & vbLf & second, startupMode:="multipath")
+                 Assert.Equal({first, first & "/a", second, second & "/b"}.OrderBy(Function(item) item).ToArray, Items(main.ListBox1).OrderBy(Function(item) item).ToArray)
              End Sub)
+        OnUI(Sub() Assert.Equal(2, Items(LoadForm1(Share(remote), startupMode:="multipath").ListBox1).Length))
     End Sub
 
     <Fact>
