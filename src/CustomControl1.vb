@@ -27,6 +27,11 @@ Namespace Global.CustomControl1
         Public Sub SetToolTips(ByVal text As String, ByVal control As System.Windows.Forms.Control)
             toolTips.SetToolTip(control, text)
         End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then toolTips.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
 End Namespace

@@ -66,11 +66,11 @@ Partial Public Class Form1
         i = 0
         loc1 = Label8.Location
 
-        ' Labels from the previous call are removed by name before new ones are added. The "alb"
-        ' plus 80-plus-index names here must match the ones built below.
+        ' Labels from the previous call are disposed, which takes them off the form, before new
+        ' ones are added. The "alb" plus 80-plus-index names here must match the ones built below.
         For j = 0 To lastDeviceNumber - 1
             Try
-                Me.Controls.RemoveByKey(System.Convert.ToString("alb" & (80 + j)))
+                Me.Controls(System.Convert.ToString("alb" & (80 + j))).Dispose()
             Catch ex As System.Exception
             End Try
         Next
@@ -242,7 +242,7 @@ Partial Public Class Form1
 
                     Dim oDir As New DirectoryInfo(path)
 
-                    For Each oFile As FileInfo In oDir.GetFiles("*.*", SearchOption.AllDirectories)
+                    For Each oFile As FileInfo In getAllFiles(oDir)
 
                         If isImageFile(oFile) = True Then
                             ' Only the first image found is decoded. The rest are recorded by path

@@ -51,18 +51,19 @@ Partial Public Class Form1
 
 			If TextBox1.Text.Trim.IndexOf("\\") <> 0 Then isLocalPath = True
 
-			' Trailing backslashes are removed so the path matches the ComboBox items in
-			' canQuickSearch and the AL entries in isRootPath.
-			If TextBox1.Text.Length - 1 = TextBox1.Text.LastIndexOf("\") Then
-				TextBox1.Text = TextBox1.Text.Remove(TextBox1.Text.LastIndexOf("\"), 1)
-			End If
-
-			Dim i As Integer = 1
-			Me.AL.Add(TextBox1.Text)
-			Dim di As New IO.DirectoryInfo("" & TextBox1.Text)
-			Me.AL_Table.Rows.Add(di.FullName, di.LastWriteTime)
-			Me.ProgressBar1.Value = 10
 			Try
+				' Trailing backslashes are removed so the path matches the ComboBox items in
+				' canQuickSearch and the AL entries in isRootPath.
+				If TextBox1.Text.EndsWith("\") Then
+					TextBox1.Text = TextBox1.Text.Remove(TextBox1.Text.LastIndexOf("\"), 1)
+				End If
+
+				Dim i As Integer = 1
+				Me.AL.Add(TextBox1.Text)
+				' A bare "C:" is read with its root backslash, as the scan below does.
+				Dim di As New IO.DirectoryInfo("" & TextBox1.Text & If(TextBox1.Text.Length = 2 AndAlso TextBox1.Text.IndexOf(":") = 1, "\", ""))
+				Me.AL_Table.Rows.Add(di.FullName, di.LastWriteTime)
+				Me.ProgressBar1.Value = 10
 				Dim EstimateBarVal As Integer = 0
 				' searchString.dat and searchString2.dat hold separate caches for the top-level
 				' listing and the cbListAll listing, since the two produce different folder lists.
@@ -119,7 +120,7 @@ Partial Public Class Form1
 
 			If TextBox1.Text.Trim.IndexOf("\\") <> 0 Then isLocalPath = True
 
-			If TextBox1.Text.Length - 1 = TextBox1.Text.LastIndexOf("\") Then
+			If TextBox1.Text.EndsWith("\") Then
 				TextBox1.Text = TextBox1.Text.Remove(TextBox1.Text.LastIndexOf("\"), 1)
 			End If
 
@@ -145,7 +146,7 @@ Partial Public Class Form1
 
 					updateArray.Add(tmpPathArray(i).ToString)
 					Me.AL.Add(tmpPathArray(i).ToString)
-					Dim di As New IO.DirectoryInfo("" & tmpPathArray(i).ToString)
+					Dim di As New IO.DirectoryInfo("" & tmpPathArray(i).ToString & If(tmpPathArray(i).ToString.Length = 2 AndAlso tmpPathArray(i).ToString.IndexOf(":") = 1, "\", ""))
 					Me.AL_Table.Rows.Add(di.FullName, di.LastWriteTime)
 				Next
 			Else
@@ -269,7 +270,7 @@ Partial Public Class Form1
 				Try
 					' A folder is shown if any file anywhere below it is a video. Unreadable
 					' folders are skipped without a message.
-					Dim FFiles As IO.FileInfo() = New System.IO.DirectoryInfo("" & di).GetFiles("*.*", IO.SearchOption.AllDirectories)
+					Dim FFiles As IO.FileInfo() = getAllFiles(New System.IO.DirectoryInfo("" & di))
 					Dim FFiles2 As IO.FileInfo
 					For Each FFiles2 In FFiles
 						Application.DoEvents()
@@ -310,6 +311,24 @@ Partial Public Class Form1
 
 	End Sub
 
+	' Every file below folder, in the order GetFiles with AllDirectories gives them, but a
+	' subfolder that can't be read is skipped instead of failing the whole listing.
+	Public Function getAllFiles(ByVal folder As IO.DirectoryInfo) As IO.FileInfo()
+		Dim files As New List(Of IO.FileInfo)
+		Dim folders As New List(Of IO.DirectoryInfo)
+		folders.Add(folder)
+		Dim i As Integer = 0
+		While i < folders.Count
+			Try
+				files.AddRange(folders(i).GetFiles("*.*"))
+				folders.AddRange(folders(i).GetDirectories())
+			Catch ex As Exception
+			End Try
+			i += 1
+		End While
+		Return files.ToArray
+	End Function
+
 	Private Function canQuickSearch() As Boolean
 		Me.matchComboxIndex = -1
 		canQuickSearch = True
@@ -324,7 +343,7 @@ Partial Public Class Form1
 					tmpStr = tmpStr.Remove(tmpStr.LastIndexOf("\"), 1)
 				End If
 				' This also rewrites TextBox1 as a side effect on every loop pass.
-				If Me.TextBox1.Text.Length - 1 = Me.TextBox1.Text.LastIndexOf("\") Then
+				If Me.TextBox1.Text.EndsWith("\") Then
 					Me.TextBox1.Text = Me.TextBox1.Text.Remove(Me.TextBox1.Text.LastIndexOf("\"), 1)
 				End If
 				If String.Compare(Me.TextBox1.Text.ToLower.Trim, tmpStr.ToLower.Trim) = 0 Then
@@ -370,7 +389,7 @@ Partial Public Class Form1
 			' of every image, video and .lnk file under them, joined with no separator.
 			If InStr(currentPath, ".lnk") = 0 And isRootPath(currentPath, nextPath) = False Then
 				Try
-					Dim FFiles As IO.FileInfo() = New System.IO.DirectoryInfo(currentPath).GetFiles("*.*", IO.SearchOption.AllDirectories)
+					Dim FFiles As IO.FileInfo() = getAllFiles(New System.IO.DirectoryInfo(currentPath))
 					Dim FFiles2 As IO.FileInfo
 					For Each FFiles2 In FFiles
 						Application.DoEvents()
@@ -444,7 +463,7 @@ Partial Public Class Form1
 				' The next sorted entry starting with this path means it has listed subfolders.
 				' Such an entry counts only its own top-level videos, since the deeper entries
 				' count theirs in their own turn.
-				If String.Compare(currentPath.ToLower, currentItem.ToLower) = 0 Or (nextPath.Length >= currentPath.Length And nextPath.ToLower.IndexOf(currentPath.ToLower) = 0) Then
+				If String.Compare(currentPath.ToLower, currentItem.ToLower) = 0 Or (nextPath.Length >= currentPath.Length And nextPath.ToLower.IndexOf(currentPath.ToLower & Path.DirectorySeparatorChar) = 0) Then
 					isRootPath = True
 				End If
 			End If

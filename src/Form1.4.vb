@@ -419,9 +419,13 @@ Partial Public Class Form1
                 e.DrawBackground()
                 e.DrawFocusRectangle()
             Else
-                e.Graphics.FillRectangle(New SolidBrush(backgroundColor), e.Bounds)
+                Using backgroundBrush As New SolidBrush(backgroundColor)
+                    e.Graphics.FillRectangle(backgroundBrush, e.Bounds)
+                End Using
             End If
-            e.Graphics.DrawString(ListBox1.Items(e.Index), New Font("新細明體", 9, FontStyle.Regular), New SolidBrush(e.ForeColor), e.Bounds.X + 1, e.Bounds.Y + 2)
+            Using itemFont As New Font("新細明體", 9, FontStyle.Regular), itemBrush As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(ListBox1.Items(e.Index), itemFont, itemBrush, e.Bounds.X + 1, e.Bounds.Y + 2)
+            End Using
 
             ListBox1.ItemHeight = 16
 
@@ -507,7 +511,8 @@ Partial Public Class Form1
 
             path = r.ReadLine.Trim
 
-            If Not (String.Compare(path, _
+            ' Blank lines are no paths and are left out.
+            If path.Length > 0 And Not (String.Compare(path, _
                 "++++++++++++++++Remote Path++++++++++++++++") = 0) Then
                 ComboBox1.Items.Add(path)
             End If
@@ -529,7 +534,7 @@ Partial Public Class Form1
                         End If
                     End If
                 End If
-            ElseIf Not (String.Compare(path, _
+            ElseIf path.Length > 0 And Not (String.Compare(path, _
                 "++++++++++++++++Remote Path++++++++++++++++") = 0) Then
                 remotePathList.Add(path) 'get the remote path list
                 path = path.ToLower
@@ -543,7 +548,8 @@ Partial Public Class Form1
 
             End If
 
-            lineNum += 1
+            ' The next line's place in ComboBox1, which holds neither the marker nor blank lines.
+            lineNum = ComboBox1.Items.Count
         End While
         r.Close()
         fs.Close()
@@ -570,7 +576,8 @@ Partial Public Class Form1
         Dim r As StreamReader = New StreamReader(fs, System.Text.Encoding.UTF8)
         Dim str As String = ""
 
-        While (r.Peek() <> -1)
+        ' The file holds one set of three lines; blank lines after it are not read.
+        If (r.Peek() <> -1) Then
 
             str = r.ReadLine.Trim
             If (String.Compare(str, "multipath") <> 0) Then
@@ -589,7 +596,7 @@ Partial Public Class Form1
                 hiddenLnk = True
             End If
 
-        End While
+        End If
         r.Close()
         fs.Close()
 

@@ -15,7 +15,7 @@ Partial Public Class Form1
     Dim videoExtensionList As ArrayList
     Dim imageExtensionList As ArrayList
     Dim allowclose As Boolean
-    Private Declare Function RemoveMenu Lib "user32" (ByVal hMenu As IntPtr, ByVal nPosition As Integer, ByVal wFlags As Long) As IntPtr
+    Private Declare Function RemoveMenu Lib "user32" (ByVal hMenu As IntPtr, ByVal nPosition As Integer, ByVal wFlags As Integer) As IntPtr
     Private Declare Function GetSystemMenu Lib "user32" (ByVal hWnd As IntPtr, ByVal bRevert As Boolean) As IntPtr
     Private Declare Function GetMenuItemCount Lib "user32" (ByVal hMenu As IntPtr) As Integer
     Private Declare Function DrawMenuBar Lib "user32" (ByVal hwnd As IntPtr) As Boolean
@@ -155,8 +155,7 @@ Partial Public Class Form1
                         If newfolder.Parent.Exists Then
                             If MsgBox(message, MsgBoxStyle.YesNo, "覆製資料夾") = MsgBoxResult.Yes Then
                                 Dim fileCount As Integer
-                                fileCount = My.Computer.FileSystem.GetFiles("" + oldFolder.FullName _
-                                , FileIO.SearchOption.SearchAllSubDirectories).Count
+                                fileCount = getAllFiles(oldFolder).Length
                                 ' An empty source folder would make the division below divide by
                                 ' zero, so the count is clamped to 1.
                                 If (fileCount <= 0) Then
@@ -169,8 +168,13 @@ Partial Public Class Form1
                                 ProgressBar1.Value = 0
                                 systemBusy(True)
                                 ' Overwrite is True, so files already in the destination are
-                                ' replaced.
-                                CopyDirectory(oldFolder.FullName, newfolder.FullName, ProgressBarPerValue, True)
+                                ' replaced. A copy that fails part way shows why, and what was
+                                ' copied stays.
+                                Try
+                                    CopyDirectory(oldFolder.FullName, newfolder.FullName, ProgressBarPerValue, True)
+                                Catch ex As Exception
+                                    MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, "覆製資料夾")
+                                End Try
                                 systemBusy(False)
 
                                 updateFolderList()
@@ -222,6 +226,10 @@ Partial Public Class Form1
         Dim objSourceDir As New DirectoryInfo(SourcePath)
         Dim objDestDir As New DirectoryInfo(DestPath)
         If objSourceDir.Exists Then
+            ' A destination inside the source would copy its own new folders again and again.
+            If (objDestDir.FullName & Path.DirectorySeparatorChar).StartsWith(objSourceDir.FullName.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar) Then
+                Throw New IOException("Destination directory is inside the source directory: " + objDestDir.FullName)
+            End If
             'if directory does not exist, create it.
             If Not objDestDir.Parent.Exists Then
                 Throw New DirectoryNotFoundException _

@@ -34,9 +34,9 @@ Public Class PlayList
             Dim di As New IO.DirectoryInfo(path)
             Dim acFiles() As System.IO.FileInfo
 
-            ' A missing path or any unreadable subfolder makes GetFiles throw for the whole tree,
-            ' so nothing is listed and the no-video branch runs.
-            acFiles = di.GetFiles("*.*", System.IO.SearchOption.AllDirectories)
+            ' A missing path lists nothing, so the no-video branch runs. An unreadable subfolder
+            ' is skipped.
+            acFiles = Form1.getAllFiles(di)
 
             For Each File As IO.FileInfo In acFiles
                 If Form1.isVideoFile(File) = True Then

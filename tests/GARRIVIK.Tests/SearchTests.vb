@@ -3,7 +3,8 @@ Imports GARRIVIK
 Public Class SearchTests
     <Fact>
     Public Sub Search_KeepsFoldersMatchingEveryKeyword_InPathOrFileNames_NotInTheRootPath_AndXBringsTheListBack()
-        Dim root As String = Tree("alpha one/x.mp4", "alpha gamma/y.mp4", "Delta/zeta.mp4")
+        ' Deltas, listed after Delta, starts with its name: Delta is no root for that.
+        Dim root As String = Tree("alpha one/x.mp4", "alpha gamma/y.mp4", "Delta/zeta.mp4", "Deltas/omega.mp4")
         OnUI(Sub()
                  Dim main As Form1 = LoadForm1(root)
                  Dim all As String() = Items(main.ListBox1)

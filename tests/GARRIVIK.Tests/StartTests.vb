@@ -5,7 +5,8 @@ Public Class StartTests
     Public Sub Start_ListsTheFoldersHoldingVideos_AndShowsTheTrialMessage()
         Dim root As String = Tree("a/x.mp4", "b/c/y.avi", "empty/readme.txt", "b/notes.txt")
         OnUI(Sub()
-                 Dim main As Form1 = LoadForm1(root)
+                 ' path.txt ending in a blank line, as a hand-edited one may.
+                 Dim main As Form1 = LoadForm1(root & vbLf & vbLf)
                  Assert.Equal({root, root & "/a", root & "/b", root & "/b/c"}, Items(main.ListBox1))
                  Assert.Equal("4 個資料夾內找到 2 個影片檔", main.lbListInfo.Text)
                  Assert.Contains(Messages, Function(m) m.Contains("試用期已過"))
@@ -23,6 +24,13 @@ Public Class UpdateTests
                  main.cbListAll.Checked = True
                  main.Button2.PerformClick()
                  Assert.Equal({root, root & "/a", root & "/a/b", root & "/a/b/c"}, Items(main.ListBox1))
+
+                 ' An emptied path box lists nothing: the error is shown and the window stays usable.
+                 main.ComboBox1.Text = ""
+                 main.Button2.PerformClick()
+                 Assert.Contains(Messages, Function(m) m.StartsWith("err01"))
+                 Assert.Empty(main.ListBox1.Items)
+                 Assert.True(main.Button2.Enabled)
              End Sub)
     End Sub
 
@@ -48,7 +56,8 @@ Public Class UpdateTests
                  Dim main As Form1 = LoadForm1(Share(remote) & vbLf & first & vbLf & second, startupMode:="multipath")
                  Assert.Equal({first, first & "/a", second, second & "/b"}.OrderBy(Function(item) item).ToArray, Items(main.ListBox1).OrderBy(Function(item) item).ToArray)
              End Sub)
-        OnUI(Sub() Assert.Equal(2, Items(LoadForm1(Share(remote), startupMode:="multipath").ListBox1).Length))
+        ' The Path Setting layout, where no server path exists here: the share path is chosen.
+        OnUI(Sub() Assert.Equal(2, Items(LoadForm1(first & "/missing" & vbLf & "++++++++++++++++Remote Path++++++++++++++++" & vbLf & Share(remote), startupMode:="multipath").ListBox1).Length))
     End Sub
 
     <Fact>
