@@ -91,25 +91,25 @@ Partial Public Class Form1
                 ' position.
                 l.Location = New System.Drawing.Point(loc1.X, loc1.Y + (i * 75))
                 statusdisp &= "Free in " & m("DeviceID") & vbCrLf
-                ' Dividing by 1024 three times turns bytes into GB despite the variable names. For
-                ' example, 2,199,023,255,552 bytes becomes 2048, which is then shown as 2.0 TB.
-                Dim total As Double = CDbl(m("Size") / MF_BYPOSITION / MF_BYPOSITION / MF_BYPOSITION)
-                Dim freeMB As Double = CDbl(m("FreeSpace") / MF_BYPOSITION / MF_BYPOSITION / MF_BYPOSITION)
+                ' Dividing by 1024 three times turns bytes into GB. For example, 2,199,023,255,552
+                ' bytes becomes 2048, which is then shown as 2.0 TB.
+                Dim total As Double = CDbl(m("Size") / 1024 / 1024 / 1024)
+                Dim freeGB As Double = CDbl(m("FreeSpace") / 1024 / 1024 / 1024)
                 ' Values of 1000 GB or more are shown in TB by dividing by 1024 again. Values
                 ' under 1 GB are multiplied by 1024 to give MB, so 0.5 becomes 512 MB.
-                If freeMB >= 1000 Then ' 1TB
-                    statusdisp = statusdisp & String.Format("{0:n1}", freeMB / MF_BYPOSITION) & " TB" & vbCrLf
-                ElseIf freeMB < 1 Then
-                    statusdisp = statusdisp & String.Format("{0:n1}", freeMB * MF_BYPOSITION) & " MB" & vbCrLf
+                If freeGB >= 1000 Then ' 1TB
+                    statusdisp = statusdisp & String.Format("{0:n1}", freeGB / 1024) & " TB" & vbCrLf
+                ElseIf freeGB < 1 Then
+                    statusdisp = statusdisp & String.Format("{0:n1}", freeGB * 1024) & " MB" & vbCrLf
                 Else
-                    statusdisp = statusdisp & String.Format("{0:n1}", freeMB) & " GB" & vbCrLf
+                    statusdisp = statusdisp & String.Format("{0:n1}", freeGB) & " GB" & vbCrLf
                 End If
 
 
                 If total >= 1000 Then ' 1TB
-                    statusdisp = statusdisp & "-------------" & vbCrLf & "(MAX.)" & vbCrLf & String.Format("{0:n2}", total / MF_BYPOSITION) & " TB"
+                    statusdisp = statusdisp & "-------------" & vbCrLf & "(MAX.)" & vbCrLf & String.Format("{0:n2}", total / 1024) & " TB"
                 ElseIf total < 1 Then
-                    statusdisp = statusdisp & "-------------" & vbCrLf & "(MAX.)" & vbCrLf & String.Format("{0:n2}", total * MF_BYPOSITION) & " MB"
+                    statusdisp = statusdisp & "-------------" & vbCrLf & "(MAX.)" & vbCrLf & String.Format("{0:n2}", total * 1024) & " MB"
                 Else
                     statusdisp = statusdisp & "-------------" & vbCrLf & "(MAX.)" & vbCrLf & String.Format("{0:n1}", total) & " GB"
 
@@ -121,7 +121,7 @@ Partial Public Class Form1
                     .AutoSize = True
                     ' lowSpaceLimit is compared against the GB figure, so a drive with 10 GB free
                     ' or less is drawn red.
-                    If freeMB <= lowSpaceLimit Then
+                    If freeGB <= lowSpaceLimit Then
                         .BackColor = Color.Red
                         .SetBGColor(Color.Red)
                         .SetToolTips("磁碟機空間沙於 10 GB", l)

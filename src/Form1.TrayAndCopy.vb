@@ -48,9 +48,9 @@ Partial Public Class Form1
         ToolStripMenuItem2.Enabled = enableCloseButton
         Dim n As Integer = GetMenuItemCount(hmenu)
         ' Removes the last item first so that position n - 2 still points at the item before it.
-        ' 1024 is MF_BYPOSITION, so both calls count positions from the top of the system menu.
-        RemoveMenu(hmenu, n - 1, 1024 Or 2)
-        RemoveMenu(hmenu, n - 2, 1024 Or 2)
+        ' MF_BYPOSITION makes both calls count positions from the top of the system menu.
+        RemoveMenu(hmenu, n - 1, MF_BYPOSITION Or 2)
+        RemoveMenu(hmenu, n - 2, MF_BYPOSITION Or 2)
         DrawMenuBar(hwnd)
     End Sub
 
