@@ -67,7 +67,7 @@ Partial Public Class Form1
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
         Me.SeachingTimer = New System.Windows.Forms.Timer(Me.components)
         Me.DataGridView1 = New System.Windows.Forms.DataGridView()
-        Me.cbSortByCreateDate = New System.Windows.Forms.CheckBox()
+        Me.cbSortByLastWriteDate = New System.Windows.Forms.CheckBox()
         Me.lbListInfo = New System.Windows.Forms.Label()
         Me.Label8 = New System.Windows.Forms.Label()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
@@ -534,15 +534,15 @@ Partial Public Class Form1
         Me.DataGridView1.TabIndex = 27
         Me.DataGridView1.Visible = False
         '
-        'cbSortByCreateDate
+        'cbSortByLastWriteDate
         '
-        Me.cbSortByCreateDate.AutoSize = True
-        Me.cbSortByCreateDate.Location = New System.Drawing.Point(577, 36)
-        Me.cbSortByCreateDate.Name = "cbSortByCreateDate"
-        Me.cbSortByCreateDate.Size = New System.Drawing.Size(108, 16)
-        Me.cbSortByCreateDate.TabIndex = 28
-        Me.cbSortByCreateDate.Text = "依修改日期排序"
-        Me.cbSortByCreateDate.UseVisualStyleBackColor = True
+        Me.cbSortByLastWriteDate.AutoSize = True
+        Me.cbSortByLastWriteDate.Location = New System.Drawing.Point(577, 36)
+        Me.cbSortByLastWriteDate.Name = "cbSortByLastWriteDate"
+        Me.cbSortByLastWriteDate.Size = New System.Drawing.Size(108, 16)
+        Me.cbSortByLastWriteDate.TabIndex = 28
+        Me.cbSortByLastWriteDate.Text = "依修改日期排序"
+        Me.cbSortByLastWriteDate.UseVisualStyleBackColor = True
         '
         'lbListInfo
         '
@@ -594,7 +594,7 @@ Partial Public Class Form1
         Me.Controls.Add(Me.DataGridView1)
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.HScrollBar1)
-        Me.Controls.Add(Me.cbSortByCreateDate)
+        Me.Controls.Add(Me.cbSortByLastWriteDate)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.lbClear)
         Me.Controls.Add(Me.lbTips)

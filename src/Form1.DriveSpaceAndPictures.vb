@@ -27,7 +27,7 @@ Partial Public Class Form1
     Friend WithEvents TSMI_ExportList As ToolStripMenuItem
     Friend WithEvents SeachingTimer As Timer
     Friend WithEvents DataGridView1 As DataGridView
-    Friend WithEvents cbSortByCreateDate As CheckBox
+    Friend WithEvents cbSortByLastWriteDate As CheckBox
     Friend WithEvents CheckUpdatePostToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents AboutGARRIVIKToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
@@ -54,7 +54,7 @@ Partial Public Class Form1
 #End Region
 
 #Region "Load Drive Space"
-    Private Sub frmSysTray_Load(ByVal isHostDevice As Boolean)
+    Private Sub loadDriveSpace(ByVal isHostDevice As Boolean)
         Dim m As ManagementObject
         Dim mo As ManagementObjectSearcher
         Dim i As Integer
@@ -366,7 +366,7 @@ Partial Public Class Form1
         End If
 
     End Sub
-    Private Sub sortByCreateDate(ByVal byCreateDate As Boolean, ByVal isSystemBusy As Boolean)
+    Private Sub sortByLastWriteDate(ByVal byLastWriteDate As Boolean, ByVal isSystemBusy As Boolean)
         Dim selectedItemName As String = ""
 
         picBox1.Image = Nothing
@@ -385,7 +385,7 @@ Partial Public Class Form1
         ' The list is hidden while it is filled so it is not redrawn for every item. DoEvents
         ' keeps the window responsive during long fills.
         ListBox1.Visible = False
-        If byCreateDate = True Then
+        If byLastWriteDate = True Then
             DataGridView1.DataSource = AL_Table
             DataGridView1.AutoResizeColumns()
             ' Column 1 holds the date and column 0 holds the name that is copied into the list,
@@ -407,7 +407,7 @@ Partial Public Class Form1
 
         If isSystemBusy = False Then
             ' The previous selection is restored only for the name order.
-            If selectedItemName.Length > 0 And byCreateDate = False Then
+            If selectedItemName.Length > 0 And byLastWriteDate = False Then
                 ListBox1.SelectedIndex = ListBox1.Items.IndexOf(selectedItemName)
             End If
             systemBusy(False)

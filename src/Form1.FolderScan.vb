@@ -22,7 +22,7 @@ Partial Public Class Form1
 		' run.
 		Me.startToUpdateList = True
 
-		frmSysTray_Load(TextBox1.Text.Trim.IndexOf("\\") <> 0)
+		loadDriveSpace(TextBox1.Text.Trim.IndexOf("\\") <> 0)
 		Me.HScrollBar1.Value = 0
 		Me.HScrollBar1.Maximum = 0
 		Me.picBox1.Image = Nothing
@@ -82,10 +82,10 @@ Partial Public Class Form1
 				addNextLvFolder(1, TextBox1.Text, EstimateBarVal + 1, 75)
 				AL.Sort()
 				Me.ToolStripStatusLabel1.Text = "Listing Folders."
-				If Me.cbSortByCreateDate.Checked = True Then
-					sortByCreateDate(True, True)
+				If Me.cbSortByLastWriteDate.Checked = True Then
+					sortByLastWriteDate(True, True)
 				Else
-					sortByCreateDate(False, True)
+					sortByLastWriteDate(False, True)
 				End If
 				If canQuickSearch() = False Then
 					updateSearchStringFromDrive()
@@ -190,10 +190,10 @@ Partial Public Class Form1
 				Next
 				AL.Sort()
 				Me.ToolStripStatusLabel1.Text = "Listing Folders."
-				If Me.cbSortByCreateDate.Checked = True Then
-					sortByCreateDate(True, True)
+				If Me.cbSortByLastWriteDate.Checked = True Then
+					sortByLastWriteDate(True, True)
 				Else
-					sortByCreateDate(False, True)
+					sortByLastWriteDate(False, True)
 				End If
 				If canQuickSearch() = False Then
 					updateSearchStringFromDrive()

@@ -80,7 +80,7 @@ Partial Public Class Form1
 
         ListBox1.Items.Clear()
 
-        If TextBox2.Text.Length > 0 Or Not cbSortByCreateDate.Checked Then
+        If TextBox2.Text.Length > 0 Or Not cbSortByLastWriteDate.Checked Then
             If mainList.Count > 0 Then
                 For i = 0 To mainList.Count - 1
                     ListBox1.Items.Add(mainList(i).ToString)

@@ -280,13 +280,13 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub cbSortByLastWriteDate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbSortByCreateDate.CheckedChanged
+    Private Sub cbSortByLastWriteDate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbSortByLastWriteDate.CheckedChanged
         ' Clears the search box before re-sorting.
         TextBox2.Text = ""
-        If cbSortByCreateDate.Checked Then
-            sortByCreateDate(True, False)
+        If cbSortByLastWriteDate.Checked Then
+            sortByLastWriteDate(True, False)
         Else
-            sortByCreateDate(False, False)
+            sortByLastWriteDate(False, False)
         End If
 
     End Sub
@@ -344,7 +344,7 @@ Partial Public Class Form1
         ChangeCharToHalf = result
     End Function
 
-    Private Sub lbTips_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbTips.MouseClick
+    Private Sub lbTips_MouseClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbTips.MouseClick
         ToolTip1.IsBalloon = False
         ToolTip1.ToolTipTitle = "Tips"
         ToolTip1.ToolTipIcon = ToolTipIcon.Info

@@ -28,9 +28,9 @@ Public Class SearchTests
         Directory.SetLastWriteTime(root, #1/1/2000#)
         OnUI(Sub()
                  Dim main As Form1 = LoadForm1(root)
-                 main.cbSortByCreateDate.Checked = True
+                 main.cbSortByLastWriteDate.Checked = True
                  Assert.Equal({root & "/a", root & "/b", root}, Items(main.ListBox1))
-                 main.cbSortByCreateDate.Checked = False
+                 main.cbSortByLastWriteDate.Checked = False
                  Assert.Equal({root, root & "/a", root & "/b"}, Items(main.ListBox1))
              End Sub)
     End Sub
