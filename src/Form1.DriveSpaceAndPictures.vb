@@ -70,7 +70,7 @@ Partial Public Class Form1
         ' ones are added. The "alb" plus 80-plus-index names here must match the ones built below.
         For j = 0 To lastDeviceNumber - 1
             Try
-                Me.Controls(System.Convert.ToString("alb" & (80 + j))).Dispose()
+                Me.Controls("alb" & (80 + j)).Dispose()
             Catch ex As System.Exception
             End Try
         Next
@@ -86,7 +86,7 @@ Partial Public Class Form1
                 statusdisp = ""
                 Dim l As MyLabel = New MyLabel
                 l.SetDirText(m("DeviceID"))
-                l.Name = System.Convert.ToString("alb" & (80 + i))
+                l.Name = "alb" & (80 + i)
                 ' Each drive label is stacked 75 px below the previous one, starting at Label8's
                 ' position.
                 l.Location = New System.Drawing.Point(loc1.X, loc1.Y + (i * 75))
@@ -166,7 +166,7 @@ Partial Public Class Form1
             ' changePic runs first so that HScrollBar1.Maximum reflects the newly selected folder
             ' before the background colour is chosen from it.
             changePic(System.Convert.ToString(ListBox1.SelectedItem), -1)
-            dirInfo = New DirectoryInfo("" & System.Convert.ToString(ListBox1.SelectedItem))
+            dirInfo = New DirectoryInfo(System.Convert.ToString(ListBox1.SelectedItem))
             ToolStripStatusLabel1.Text = System.Convert.ToString(ListBox1.SelectedItem) & " [" & dirInfo.LastWriteTime & "]"
             ' The background colour only changes once it has been moved off the default Control
             ' colour.
@@ -263,7 +263,7 @@ Partial Public Class Form1
                             ' Holds the lowercase file name without its extension, for example
                             ' "Cover.JPG" becomes "cover". It shares indexes with imageList and
                             ' DirectoryList.
-                            imageListBySearch.Add(Replace(System.Convert.ToString(oFile.Name.ToLower), System.Convert.ToString(oFile.Extension.ToLower), ""))
+                            imageListBySearch.Add(Replace(oFile.Name.ToLower, oFile.Extension.ToLower, ""))
                             DirectoryList.Add(System.Convert.ToString(oFile.Directory))
                             picCount = picCount + 1
                             chk = True
@@ -393,7 +393,7 @@ Partial Public Class Form1
             DataGridView1.Sort(DataGridView1.Columns(1), System.ComponentModel.ListSortDirection.Descending)
             For i = 0 To DataGridView1.RowCount - 1
                 Application.DoEvents()
-                ListBox1.Items.Add(System.Convert.ToString(DataGridView1(0, i).Value.ToString))
+                ListBox1.Items.Add(DataGridView1(0, i).Value.ToString)
             Next
 
         Else

@@ -61,7 +61,7 @@ Partial Public Class Form1
 				Dim i As Integer = 1
 				Me.AL.Add(TextBox1.Text)
 				' A bare "C:" is read with its root backslash, as the scan below does.
-				Dim di As New IO.DirectoryInfo("" & TextBox1.Text & If(TextBox1.Text.Length = 2 AndAlso TextBox1.Text.IndexOf(":") = 1, "\", ""))
+				Dim di As New IO.DirectoryInfo(TextBox1.Text & If(TextBox1.Text.Length = 2 AndAlso TextBox1.Text.IndexOf(":") = 1, "\", ""))
 				Me.AL_Table.Rows.Add(di.FullName, di.LastWriteTime)
 				Me.ProgressBar1.Value = 10
 				Dim EstimateBarVal As Integer = 0
@@ -109,7 +109,7 @@ Partial Public Class Form1
 				End If
 				Me.ProgressBar1.Value = 100
 			Catch ex As Exception
-				MsgBox("err01: " & ex.Message.ToString)
+				MsgBox("err01: " & ex.Message)
 			End Try
 			systemBusy(False)
 		Else
@@ -146,7 +146,7 @@ Partial Public Class Form1
 
 					updateArray.Add(tmpPathArray(i).ToString)
 					Me.AL.Add(tmpPathArray(i).ToString)
-					Dim di As New IO.DirectoryInfo("" & tmpPathArray(i).ToString & If(tmpPathArray(i).ToString.Length = 2 AndAlso tmpPathArray(i).ToString.IndexOf(":") = 1, "\", ""))
+					Dim di As New IO.DirectoryInfo(tmpPathArray(i).ToString & If(tmpPathArray(i).ToString.Length = 2 AndAlso tmpPathArray(i).ToString.IndexOf(":") = 1, "\", ""))
 					Me.AL_Table.Rows.Add(di.FullName, di.LastWriteTime)
 				Next
 			Else
@@ -164,7 +164,7 @@ Partial Public Class Form1
 
 					updateArray.Add(tmpRemoteArray(i).ToString)
 					Me.AL.Add(tmpRemoteArray(i).ToString)
-					Dim di As New IO.DirectoryInfo("" & tmpRemoteArray(i).ToString)
+					Dim di As New IO.DirectoryInfo(tmpRemoteArray(i).ToString)
 					Me.AL_Table.Rows.Add(di.FullName, di.LastWriteTime)
 				Next
 			End If
@@ -213,7 +213,7 @@ Partial Public Class Form1
 				End If
 				Me.ProgressBar1.Value = 100
 			Catch ex As Exception
-				MsgBox("err01b: " & ex.Message.ToString)
+				MsgBox("err01b: " & ex.Message)
 			End Try
 			systemBusy(False)
 			ListBox1.Focus()
@@ -241,7 +241,7 @@ Partial Public Class Form1
 		If Me.hiddenLnk = False Then
 			'add lnk
 			Try
-				Dim fi_lnks As IO.FileInfo() = New IO.DirectoryInfo("" & path).GetFiles("*.lnk")
+				Dim fi_lnks As IO.FileInfo() = New IO.DirectoryInfo(path).GetFiles("*.lnk")
 				Dim fi_lnk As IO.FileInfo
 				For Each fi_lnk In fi_lnks
 					Application.DoEvents()
@@ -254,12 +254,12 @@ Partial Public Class Form1
 
 		Try
 			Dim di As String
-			For Each di In My.Computer.FileSystem.GetDirectories("" & path, strOption)
+			For Each di In My.Computer.FileSystem.GetDirectories(path, strOption)
 				Application.DoEvents()
 				Me.currentFolderNo += 1
 
 				'add parentList for contentTree
-				Dim di2 As New IO.DirectoryInfo("" & di)
+				Dim di2 As New IO.DirectoryInfo(di)
 				' Each parent folder is recorded once.
 				If Me.inParentList(di2.Parent.FullName) = False Then
 					ParentList.Add(di2.Parent.FullName)
@@ -270,11 +270,11 @@ Partial Public Class Form1
 				Try
 					' A folder is shown if any file anywhere below it is a video. Unreadable
 					' folders are skipped without a message.
-					Dim FFiles As IO.FileInfo() = getAllFiles(New System.IO.DirectoryInfo("" & di))
+					Dim FFiles As IO.FileInfo() = getAllFiles(New System.IO.DirectoryInfo(di))
 					Dim FFiles2 As IO.FileInfo
 					For Each FFiles2 In FFiles
 						Application.DoEvents()
-						If CBool(Me.isVideoFile(FFiles2)) Then
+						If Me.isVideoFile(FFiles2) Then
 							showTheFolder = True
 							Exit For
 						End If
@@ -293,10 +293,10 @@ Partial Public Class Form1
 				End If
 
 				If showTheFolder = True Then
-					Me.AL.Add("" & di)
+					Me.AL.Add(di)
 
 					'For saving purpose
-					Dim di3 As New IO.DirectoryInfo("" & di)
+					Dim di3 As New IO.DirectoryInfo(di)
 					Me.AL_Table.Rows.Add(di3.FullName, di3.LastWriteTime)
 				End If
 
@@ -521,7 +521,7 @@ Partial Public Class Form1
 		fstmRecord.Close()
 		Me.ProgressBar1.Value = 100
 		Me.ToolStripStatusLabel1.Text = "Saved to " & fileName & " [" & Me.ListBox1.Items.Count & " folder(s) found]" & "[" & Me.TotalVideoCount & " video files]"
-		Me.lbListInfo.Text = "" & Me.ListBox1.Items.Count & " 個資料夾內找到 " & Me.TotalVideoCount & " 個影片檔"
+		Me.lbListInfo.Text = Me.ListBox1.Items.Count & " 個資料夾內找到 " & Me.TotalVideoCount & " 個影片檔"
 	End Sub
 
 	Private Sub readFromFile(ByVal fileName As String)
@@ -558,11 +558,11 @@ Partial Public Class Form1
 			fstmRecord.Close()
 			Me.ProgressBar1.Value = 100
 			Me.ToolStripStatusLabel1.Text = "Loaded from " & fileName & " [" & Me.ListBox1.Items.Count & " folder(s) found]"
-			Me.lbListInfo.Text = "" & Me.ListBox1.Items.Count & " folder(s) found"
+			Me.lbListInfo.Text = Me.ListBox1.Items.Count & " folder(s) found"
 		Catch ex As Exception
 			' If the cache can't be read, search text is rebuilt from the drive, which is slow,
 			' and the result is not saved here.
-			MsgBox(ex.Message.ToString & vbNewLine & vbNewLine & "系統將會直接由伺服器讀取資料. (需要較長時間).")
+			MsgBox(ex.Message & vbNewLine & vbNewLine & "系統將會直接由伺服器讀取資料. (需要較長時間).")
 			updateSearchStringFromDrive()
 		End Try
 	End Sub
@@ -603,7 +603,7 @@ Partial Public Class Form1
 				Dim fooFile As FileInfo = My.Computer.FileSystem.GetFileInfo(folderName)
 				System.Diagnostics.Process.Start(folderName)
 			Catch ex As Exception
-				MsgBox(ex.Message.ToString)
+				MsgBox(ex.Message)
 			End Try
 		End If
 	End Sub

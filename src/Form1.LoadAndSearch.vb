@@ -57,7 +57,7 @@ Partial Public Class Form1
                 splitedWords = SplitWords(oneString)
                 oneString = String.Join("", splitedWords)
 
-                If oneString.ToString.Trim.ToLower.IndexOf(currentKeywords.ToString.Trim.ToLower) <> -1 Then
+                If oneString.Trim.ToLower.IndexOf(currentKeywords.Trim.ToLower) <> -1 Then
                     todoString.Add(mainList(i))
                     todoDate.Add(insideListDate(i))
                 End If
@@ -406,7 +406,7 @@ Partial Public Class Form1
                 backgroundColor = Color.Plum
             End If
 
-            Dim folder As New System.IO.DirectoryInfo(("" & ListBox1.Items(e.Index).ToString))
+            Dim folder As New System.IO.DirectoryInfo(ListBox1.Items(e.Index).ToString)
             If isPath(folder.FullName) Then
                 backgroundColor = Color.PaleGreen
             End If
@@ -436,7 +436,7 @@ Partial Public Class Form1
     Private Function isPath(ByVal path As String) As Boolean
         Dim i As Integer
         isPath = False
-        If path.Length = TextBox1.Text.ToString.Length And TextBox1.Text.ToString.IndexOf(path) = 0 Or path.Length = 3 Or path.Length = 2 Then
+        If path.Length = TextBox1.Text.Length And TextBox1.Text.IndexOf(path) = 0 Or path.Length = 3 Or path.Length = 2 Then
             isPath = True
         End If
 
@@ -522,7 +522,7 @@ Partial Public Class Form1
                 path = path.ToLower
 
                 Dim v As Integer
-                v = Val(System.Text.Encoding.Default.GetBytes(path.Substring(0, 1))(0).ToString)
+                v = System.Text.Encoding.Default.GetBytes(path.Substring(0, 1))(0)
 
                 ' A / line (47) is chosen ahead of share paths and after any drive letter. It is
                 ' checked as listed, since its folders' case counts.

@@ -67,7 +67,7 @@ Partial Public Class Form1
     End Sub
 
 #Region "video and extension list"
-    Public Function isVideoFile(ByVal dir As FileInfo)
+    Public Function isVideoFile(ByVal dir As FileInfo) As Boolean
         ' The same substring test as isImageFile, over the video extensions.
         For Each extension As Object In videoExtensionList
             If InStr(dir.Extension.ToLower, extension.ToString.ToLower) > 0 Then Return True
@@ -224,7 +224,7 @@ Partial Public Class Form1
         Try
             System.Diagnostics.Process.Start(searchAddress & keyword)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         End Try
 
         Dim newName As String = New MyInputBox().ShowDialog("命名資料夾", "新資料夾名稱", folder.Name)
@@ -233,7 +233,7 @@ Partial Public Class Form1
         Try
             My.Computer.FileSystem.RenameDirectory(folder.FullName, newName)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
             Exit Sub
         End Try
 

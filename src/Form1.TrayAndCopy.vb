@@ -23,7 +23,7 @@ Partial Public Class Form1
     Dim lastFormState As FormWindowState
     Dim isFormHidden As Boolean
 
-    Private Function isImageFile(ByVal dir As FileInfo)
+    Private Function isImageFile(ByVal dir As FileInfo) As Boolean
         Dim i As Integer
         Dim result As Boolean = False
         i = 0
@@ -173,7 +173,7 @@ Partial Public Class Form1
                                 Try
                                     CopyDirectory(oldFolder.FullName, newfolder.FullName, ProgressBarPerValue, True)
                                 Catch ex As Exception
-                                    MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, "覆製資料夾")
+                                    MsgBox(ex.Message, MsgBoxStyle.Critical, "覆製資料夾")
                                 End Try
                                 systemBusy(False)
 
@@ -325,7 +325,7 @@ Partial Public Class Form1
             For i As Integer = 0 To str.Length - 1
                 ' Reads the first byte of this character after the whole string is narrowed and
                 ' lowercased, using the system default encoding.
-                charCode = Val(System.Text.Encoding.Default.GetBytes(StrConv(str, VbStrConv.Narrow).ToLower.Substring(i, 1))(0).ToString)
+                charCode = System.Text.Encoding.Default.GetBytes(StrConv(str, VbStrConv.Narrow).ToLower.Substring(i, 1))(0)
                 ' Only letters, digits and space are narrowed, and the original case is kept. For
                 ' example, full-width "Ａ１" becomes "A1", while other full-width characters stay as
                 ' they are.

@@ -57,7 +57,7 @@ Public Class PlayList
                 System.Diagnostics.Process.Start(VideoList.Item(0).ToString)
                 Me.Close()
             Catch ex As Exception
-                MsgBox(ex.Message.ToString)
+                MsgBox(ex.Message)
             End Try
 
         ElseIf VideoList.Count > 1 Then
@@ -84,7 +84,7 @@ Public Class PlayList
                     Me.Close()
                 End If
             Catch ex As Exception
-                MsgBox(ex.Message.ToString)
+                MsgBox(ex.Message)
             End Try
         End If
     End Sub
