@@ -192,7 +192,6 @@ Partial Public Class Form1
 
 #Region "function"
     Private Sub changePic(ByVal path As String, ByVal changeIndex As Integer)
-        Dim i As Integer
         Dim chk As Boolean
         Dim picCount As Integer = 0
         chk = False
@@ -248,13 +247,13 @@ Partial Public Class Form1
                             ' Only the first image found is decoded. The rest are recorded by path
                             ' for the scroll bar.
                             If picCount = 0 Then
-                                Dim cli2 As New System.Net.WebClient
-                                Dim image3() As Byte
+                                Dim cli As New System.Net.WebClient
+                                Dim imageBytes() As Byte
                                 ' The bytes are loaded into a MemoryStream, so the Bitmap is built
                                 ' from memory rather than from the file on disk.
-                                image3 = cli2.DownloadData(oFile.FullName)
-                                Dim ms2 As System.IO.MemoryStream = New System.IO.MemoryStream(image3)
-                                picBox1.Image = New Bitmap(ms2)
+                                imageBytes = cli.DownloadData(oFile.FullName)
+                                Dim ms As System.IO.MemoryStream = New System.IO.MemoryStream(imageBytes)
+                                picBox1.Image = New Bitmap(ms)
                                 ' Both boxes share the same Image object.
                                 picBox2.Image = picBox1.Image
                             End If
@@ -279,9 +278,9 @@ Partial Public Class Form1
 
                     chk = True
                     Dim cli As New System.Net.WebClient
-                    Dim image2() As Byte
-                    image2 = cli.DownloadData(System.Convert.ToString(imageList.Item(changeIndex)))
-                    Dim ms As System.IO.MemoryStream = New System.IO.MemoryStream(image2)
+                    Dim imageBytes() As Byte
+                    imageBytes = cli.DownloadData(System.Convert.ToString(imageList.Item(changeIndex)))
+                    Dim ms As System.IO.MemoryStream = New System.IO.MemoryStream(imageBytes)
                     picBox1.Image = New Bitmap(ms)
                     picBox2.Image = picBox1.Image
                 End If

@@ -58,7 +58,6 @@ Partial Public Class Form1
 					TextBox1.Text = TextBox1.Text.Remove(TextBox1.Text.LastIndexOf("\"), 1)
 				End If
 
-				Dim i As Integer = 1
 				Me.AL.Add(TextBox1.Text)
 				' A bare "C:" is read with its root backslash, as the scan below does.
 				Dim di As New IO.DirectoryInfo(TextBox1.Text & If(TextBox1.Text.Length = 2 AndAlso TextBox1.Text.IndexOf(":") = 1, "\", ""))
@@ -259,10 +258,10 @@ Partial Public Class Form1
 				Me.currentFolderNo += 1
 
 				'add parentList for contentTree
-				Dim di2 As New IO.DirectoryInfo(di)
+				Dim folderInfo As New IO.DirectoryInfo(di)
 				' Each parent folder is recorded once.
-				If Me.inParentList(di2.Parent.FullName) = False Then
-					ParentList.Add(di2.Parent.FullName)
+				If Me.inParentList(folderInfo.Parent.FullName) = False Then
+					ParentList.Add(folderInfo.Parent.FullName)
 				End If
 
 				Dim showTheFolder As Boolean = False
@@ -271,10 +270,10 @@ Partial Public Class Form1
 					' A folder is shown if any file anywhere below it is a video. Unreadable
 					' folders are skipped without a message.
 					Dim FFiles As IO.FileInfo() = getAllFiles(New System.IO.DirectoryInfo(di))
-					Dim FFiles2 As IO.FileInfo
-					For Each FFiles2 In FFiles
+					Dim oFile As IO.FileInfo
+					For Each oFile In FFiles
 						Application.DoEvents()
-						If Me.isVideoFile(FFiles2) Then
+						If Me.isVideoFile(oFile) Then
 							showTheFolder = True
 							Exit For
 						End If
@@ -296,8 +295,7 @@ Partial Public Class Form1
 					Me.AL.Add(di)
 
 					'For saving purpose
-					Dim di3 As New IO.DirectoryInfo(di)
-					Me.AL_Table.Rows.Add(di3.FullName, di3.LastWriteTime)
+					Me.AL_Table.Rows.Add(folderInfo.FullName, folderInfo.LastWriteTime)
 				End If
 
 				' Recursion stops at defaultFolderLv, or at 99 levels when cbListAll is checked,
@@ -372,8 +370,6 @@ Partial Public Class Form1
 		total = Me.AL.Count
 		Dim showBarVal As Integer = 10
 		Dim count As Integer = 0
-		Dim c, n As Integer
-		c = 0 : n = 0
 		Dim searchStr As String = ""
 		For i = 0 To Me.AL.Count - 1
 			Application.DoEvents()
@@ -390,12 +386,12 @@ Partial Public Class Form1
 			If InStr(currentPath, ".lnk") = 0 And isRootPath(currentPath, nextPath) = False Then
 				Try
 					Dim FFiles As IO.FileInfo() = getAllFiles(New System.IO.DirectoryInfo(currentPath))
-					Dim FFiles2 As IO.FileInfo
-					For Each FFiles2 In FFiles
+					Dim oFile As IO.FileInfo
+					For Each oFile In FFiles
 						Application.DoEvents()
-						If Me.isImageFile(FFiles2) = True Or Me.isVideoFile(FFiles2) = True Or InStr(FFiles2.Extension.ToLower, ".lnk") > 0 Then
-							searchStr &= FFiles2.Name
-							If Me.isVideoFile(FFiles2) = True Then Me.TotalVideoCount += 1
+						If Me.isImageFile(oFile) = True Or Me.isVideoFile(oFile) = True Or InStr(oFile.Extension.ToLower, ".lnk") > 0 Then
+							searchStr &= oFile.Name
+							If Me.isVideoFile(oFile) = True Then Me.TotalVideoCount += 1
 						End If
 					Next
 				Catch ex As Exception
@@ -403,10 +399,10 @@ Partial Public Class Form1
 			ElseIf isRootPath(currentPath, nextPath) = True Then
 				Try
 					Dim FFiles As IO.FileInfo() = New System.IO.DirectoryInfo(currentPath).GetFiles("*.*", IO.SearchOption.TopDirectoryOnly)
-					Dim FFiles2 As IO.FileInfo
-					For Each FFiles2 In FFiles
+					Dim oFile As IO.FileInfo
+					For Each oFile In FFiles
 						Application.DoEvents()
-						If Me.isVideoFile(FFiles2) = True Then Me.TotalVideoCount += 1
+						If Me.isVideoFile(oFile) = True Then Me.TotalVideoCount += 1
 					Next
 				Catch ex As Exception
 				End Try
@@ -576,11 +572,10 @@ Partial Public Class Form1
 			estimateProgressBarValue = 0
 			Dim fstmRecord As FileStream = New FileStream(Application.StartupPath & "\" & fileName, FileMode.Open, FileAccess.Read)
 			Dim sr As System.IO.StreamReader = New StreamReader(fstmRecord, System.Text.Encoding.UTF8)
-			Dim line As String = ""
 			Do While Not sr.Peek() = -1
 				Application.DoEvents()
 
-				line = sr.ReadLine
+				sr.ReadLine()
 				estimateProgressBarValue += 1
 			Loop
 			sr.Close()

@@ -479,7 +479,6 @@ Partial Public Class Form1
 
     Private Sub loadTextFilePath()
 
-        Dim whereStartReadPath As ArrayList = New ArrayList()
         Dim path As String
         Dim targetPathChoiceValue As Integer
         Dim firstRemotePath As Boolean
@@ -561,8 +560,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub loadTextFileStartupMode()
-
-        Dim pathList As New ArrayList
 
         If Not File.Exists(Application.StartupPath() & "\" & "startupMode.dat") Then
             startupMode = False

@@ -14,7 +14,6 @@ Public Class Form2
     End Sub
 
     Private Sub loadTextFileStartupMode()
-        Dim aryTmp As New ArrayList
         Dim startFilename As String = Application.StartupPath & "\" & "startupMode.dat"
 
         ' Without startupMode.dat the mode falls back to single and the form is closed.
@@ -63,13 +62,7 @@ Public Class Form2
             clientList.Clear()
             originalList.Clear()
 
-            Dim lines As Integer = 0
             Dim lineObj As String = ""
-
-            Dim i, j, k As Integer
-            Dim aryTmpServer As Integer = 0
-            Dim aryTmpClient As Integer = 0
-            Dim bLastLine As Boolean = False
 
             Dim FileStr As New System.IO.FileStream(Application.StartupPath & "\" & filename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim StreamRd As New System.IO.StreamReader(FileStr, System.Text.Encoding.UTF8)

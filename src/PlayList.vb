@@ -27,7 +27,6 @@ Public Class PlayList
     Private Sub OpenVideo(ByVal path As String)
 
         VideoList.Clear()
-        Dim count As New Integer
 
         ' 載入目錄所有檔案
         Try
