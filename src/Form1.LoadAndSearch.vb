@@ -568,7 +568,7 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        'open the text file and get the local path list
+        'open the text file and get the startup mode
         Dim fs As New FileStream(Application.StartupPath() & "\" & "startupMode.dat", FileMode.Open, System.IO.FileAccess.Read)
         Dim r As StreamReader = New StreamReader(fs, System.Text.Encoding.UTF8)
         Dim str As String = ""

@@ -74,7 +74,7 @@ Public Class PlayList
     ''' </summary>
     Private Sub PlayListItem()
 
-        ' Build sure the one or no video should not do this file.
+        ' Make sure that one video or none does not play from here.
         If VideoList.Count > 1 Then
             Try
                 If ListBoxPlayList.SelectedIndex >= 0 Then
